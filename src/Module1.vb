@@ -87,16 +87,16 @@ Module Module1
 
         Dim oL As SolidEdgeFrameworkSupport.Line2d
 
-        ' SelectSet is indexed from 1. The curve starts at the end point of the first selected
-        ' line and then passes through each line's start point in selection order.
+        ' SelectSet is indexed from 1. The curve starts at the start point of the first selected
+        ' line and then passes through each line's end point in selection order.
         oL = oSel.Item(1)
-        oL.GetEndPoint(x1, y1)
+        oL.GetStartPoint(x1, y1)
 
         cPoints.Add(x1)
         cPoints.Add(y1)
 
         For Each oLine As SolidEdgeFrameworkSupport.Line2d In oSel
-            oLine.GetStartPoint(x2, y2)
+            oLine.GetEndPoint(x2, y2)
 
             cPoints.Add(x2)
             cPoints.Add(y2)
@@ -106,6 +106,12 @@ Module Module1
         ' above.
         If cPoints.Count >= 6 Then
             DrawSplineFromLines(cPoints)
+        End If
+
+        ' The lines are offered for deletion only when the curve was drawn.
+        If Err.Number <> 0 Then
+            MessageBox.Show("The spline could not be drawn.", sTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            End
         End If
 
         If DialogResult.Yes = MessageBox.Show("Macro by: www.ZenriLio.example" & vbNewLine & vbNewLine & "Delete lines ?", sTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question) Then

@@ -21,13 +21,13 @@ Public Class JobTests
 
     <Fact>
     Public Sub DraftDrawsSplineThenYesDeletesTheLines()
-        Assert.Equal("BSplineCurve2d order 4 points 10 0 0 0 10 0 20 5|Deleted Line 0 0 10 0|Deleted Line 10 0 20 5|Deleted Line 20 5 30 0|",
+        Assert.Equal("BSplineCurve2d order 4 points 0 0 10 0 20 5 30 0|Deleted Line 0 0 10 0|Deleted Line 10 0 20 5|Deleted Line 20 5 30 0|",
                      Run("Draft|Line 0 0 10 0|Line 10 0 20 5|Line 20 5 30 0", "Return"))
     End Sub
 
     <Fact>
     Public Sub PartSketchDrawsSplineThenNoKeepsTheLines()
-        Assert.Equal("BSplineCurve2d order 4 points 1 1 0 0 1 1 2 0 3 3|",
+        Assert.Equal("BSplineCurve2d order 4 points 0 0 1 1 2 0 3 3 4 0|",
                      Run("Part LayoutInPart|Line 0 0 1 1|Line 1 1 2 0|Line 2 0 3 3|Line 3 3 4 0", "Tab Return"))
     End Sub
 
