@@ -55,9 +55,6 @@ Module Module1
             End If
         End If
 
-        Dim Pt1 As SolidEdgeFrameworkSupport.Point2d = Nothing
-        Dim Pt2 As SolidEdgeFrameworkSupport.Point2d = Nothing
-
         Dim cPoints As New List(Of Double)
 
         Dim x1 As Double = 0 : Dim y1 As Double = 0

@@ -3,9 +3,6 @@
 
 Namespace SolidEdgeFrameworkSupport
 
-    Public Class Point2d
-    End Class
-
     Public Class Line2d
         Private ReadOnly x1, y1, x2, y2 As Double
 
