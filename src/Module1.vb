@@ -128,9 +128,7 @@ Module Module1
         Dim aCurvePoints() As Double
 
         Dim oProf As SolidEdgePart.Profile = Nothing
-        Dim oSpline As SolidEdgeFrameworkSupport.BSplineCurve2d
         Dim oSplines As SolidEdgeFrameworkSupport.BSplineCurves2d = Nothing
-        oSpline = Nothing
 
         ' Part
         If oApp.ActiveDocument.Type = SolidEdgeFramework.DocumentTypeConstants.igPartDocument Then
@@ -148,12 +146,8 @@ Module Module1
 
         aCurvePoints = CurvePoints.ToArray
 
-        For i As Integer = 0 To aCurvePoints.Count - 1
-            aCurvePoints(i) = aCurvePoints.ElementAt(i)
-        Next
-
         ' Order 4 is used. The point count is half the value count, so 8 values give 4 points.
-        oSpline = oSplines.AddByPoints(4, CurvePoints.Count / 2, aCurvePoints)
+        oSplines.AddByPoints(4, CurvePoints.Count / 2, aCurvePoints)
 
     End Sub
 
