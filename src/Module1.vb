@@ -68,16 +68,16 @@ Module Module1
             End
         End If
 
-        Dim exc As Boolean = False
+        Dim hasOtherObjects As Boolean = False
 
         ' Every item is checked. A single non-line in the selection rejects the whole run.
         For Each oLine As Object In oSel
             If Not TypeOf oLine Is SolidEdgeFrameworkSupport.Line2d Then
-                exc = True
+                hasOtherObjects = True
             End If
         Next
 
-        If exc Then
+        If hasOtherObjects Then
             MessageBox.Show("Selection contains object(s) other than lines.", sTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
             End
         End If
