@@ -23,27 +23,12 @@ Namespace SolidEdgeFrameworkSupport
         End Function
     End Class
 
-    Public Class BSplineCurve2d
-        Public ReadOnly Order As Integer
-        Public ReadOnly Points As Double()
-
-        Public Sub New(ByVal Order As Integer, ByVal Points As Double())
-            Me.Order = Order
-            Me.Points = Points
-        End Sub
-    End Class
-
     Public Class BSplineCurves2d
-        Inherits List(Of BSplineCurve2d)
-
         ' Adds a curve of the given order through the first PointCount points of the interleaved
-        ' x, y values, and prints its order and points.
-        Public Function AddByPoints(ByVal Order As Integer, ByVal PointCount As Integer, ByVal Points As Double()) As BSplineCurve2d
-            Dim oCurve As New BSplineCurve2d(Order, Points.Take(2 * PointCount).ToArray())
-            Add(oCurve)
-            Console.WriteLine("BSplineCurve2d order " & Order & " points " & String.Join(" ", oCurve.Points))
-            Return oCurve
-        End Function
+        ' x, y values, which here prints its order and points.
+        Public Sub AddByPoints(ByVal Order As Integer, ByVal PointCount As Integer, ByVal Points As Double())
+            Console.WriteLine("BSplineCurve2d order " & Order & " points " & String.Join(" ", Points.Take(2 * PointCount)))
+        End Sub
     End Class
 
 End Namespace
